@@ -125,6 +125,22 @@ Public Class Form1
         yearDate.Items.Add(Date.Now.Year - 3)
         yearDate.SelectedIndex = 0
         versionLabel.Text = My.Application.Info.Version.ToString
+        ' Mono never raises DataReceived: there a background thread hands each message to it.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            hiloLogger = New System.Threading.Thread(AddressOf monoDataReceived) With {.IsBackground = True}
+            hiloLogger.Start()
+        End If
+    End Sub
+    Private Sub monoDataReceived()
+        Do Until IsDisposed
+            Try
+                While SerialPort1.IsOpen AndAlso SerialPort1.BytesToRead > 0
+                    SerialPort1_DataReceived(SerialPort1, Nothing)
+                End While
+            Catch ex As Exception
+            End Try
+            System.Threading.Thread.Sleep(10)
+        Loop
     End Sub
     Private Sub descargar_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles descargar.Click
         Try
