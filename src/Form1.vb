@@ -149,7 +149,7 @@ Public Class Form1
             readFile.Clear()
             ' Header row for the CSV. Chr(59) is the ";" column separator, and hub "data" lines
             ' are appended below it.
-            readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea"
+            readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" & Chr(13) & Chr(10)
             ' Disabled so DoEvents inside delay cannot start a second download or a disconnect.
             grupo.Enabled = False
             conectar.Enabled = False
@@ -204,20 +204,21 @@ Public Class Form1
             SerialPort1.Write("read|" + year + "-12.txt")
             ProgressBar1.Value = 100
             labelStatus.Text = "Descargando... 100%"
+            delay(2)
             grupo.Enabled = True
             conectar.Enabled = True
             loading.Visible = False
             ' Still equal to the header means no "data" line arrived for any month.
-            If readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" Then
+            If readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" & Chr(13) & Chr(10) Then
                 labelStatus.Text = "No existen datos para el año seleccionado"
             Else
                 SaveFileDialog1.Filter = "Archivos CSV (*.csv*)|*.csv"
                 Try
                     If SaveFileDialog1.ShowDialog = DialogResult.OK Then
-                        ' The True argument appends to an existing file instead of replacing it.
-                        My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, readFile.Text, True)
+                        ' False writes the chosen file anew, as the dialog's replace prompt says.
+                        My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, readFile.Text, False)
+                        labelStatus.Text = "Archivo guardado correctamente"
                     End If
-                    labelStatus.Text = "Archivo guardado correctamente"
                     ProgressBar1.Value = 0
                 Catch ex As Exception
                     labelStatus.Text = "Error al guardar el archivo, intente nuevamente"
