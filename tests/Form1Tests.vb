@@ -17,7 +17,7 @@ Public Class Form1Tests
     Private Sub StartHub()
         Dim exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Hub.exe")
         hub = Process.Start("socat", "pty,raw,echo=0,link=/dev/ttyUSB0 EXEC:""mono " & exe & " " & card & """")
-        Do Until IO.File.Exists("/dev/ttyUSB0")
+        Do Until IO.File.Exists("/dev/ttyUSB0") OrElse hub.HasExited
             Threading.Thread.Sleep(50)
         Loop
     End Sub
