@@ -17,7 +17,8 @@ mount --make-rprivate /
 mount --bind /dev/null /dev/ttyS0
 export LD_PRELOAD=$PWD/stubs/bin/modemlines.so
 if [ "$1" = test ]; then
-  exec xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/QuariRa.Tests.dll
+  packages=$(dotnet nuget locals global-packages -l | sed -n 's/^global-packages: //p')
+  exec xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/QuariRa.Tests.dll
 fi
 socat pty,raw,echo=0,link=/dev/ttyUSB0 EXEC:"mono stubs/bin/Debug/net48/Hub.exe stubs/card" &
 trap "kill $!" EXIT
