@@ -227,6 +227,9 @@ Public Class Form1
             End If
 
         Catch ex As Exception
+            grupo.Enabled = True
+            conectar.Enabled = True
+            loading.Visible = False
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 

@@ -39,7 +39,7 @@ Public Class Form1Tests
         dialogTimer.Dispose()
         form.Dispose()
         If hub IsNot Nothing Then
-            hub.Kill()
+            If Not hub.HasExited Then hub.Kill()
             hub.WaitForExit()
             IO.File.Delete("/dev/ttyUSB0")
         End If
@@ -120,5 +120,23 @@ Public Class Form1Tests
         Assert.Equal("old content" & vbCrLf, Download(False, 12))
         Assert.Single(dialogs)
         Assert.NotEqual("Archivo guardado correctamente", form.labelStatus.Text)
+    End Sub
+
+    <Fact>
+    Public Sub HubUnpluggedMidDownloadLeavesTheButtonsUsable()
+        StartHub()
+        form.conectar.PerformClick()
+        Dim unplug As New Timer With {.Interval = 3000}
+        AddHandler unplug.Tick, Sub()
+                                    unplug.Stop()
+                                    hub.Kill()
+                                    hub.WaitForExit()
+                                End Sub
+        unplug.Start()
+        AnswerDialogs(True)
+        form.descargar.PerformClick()
+        Assert.Single(dialogs)
+        Assert.True(form.grupo.Enabled)
+        Assert.True(form.conectar.Enabled)
     End Sub
 End Class
