@@ -28,13 +28,13 @@ Public Class Form1
 
                     End Try
                     If SerialPort1.IsOpen Then
-                        statusText.AppendText(Chr(13) & Chr(10) & "Conectando " & port)
+                        statusText.AppendText(vbCrLf & "Conectando " & port)
                         SerialPort1.Write("ACK")
                         ' Waits two seconds while still pumping messages, so the "OK" reply has
                         ' time to set serialPortStatus.
                         delay(2)
                         If serialPortStatus = True Then
-                            statusText.AppendText(Chr(13) & Chr(10) & "Conectado a IoTHub vía " & port & Chr(13) & Chr(10))
+                            statusText.AppendText(vbCrLf & "Conectado a IoTHub vía " & port & vbCrLf)
                             grupo.Enabled = True
                             conectar.Text = "Desconectar"
                             conectar.Enabled = True
@@ -48,13 +48,13 @@ Public Class Form1
                             SerialPort1.Close()
                         End If
                     Else
-                        statusText.AppendText(Chr(13) & Chr(10) & "Puerto " & port & " no disponible")
+                        statusText.AppendText(vbCrLf & "Puerto " & port & " no disponible")
                     End If
                 Next
                 ' Still disabled here means no port answered the probe.
                 If conectar.Enabled = False Then
                     conectar.Enabled = True
-                    statusText.AppendText(Chr(13) & Chr(10) & "Error: Hub no encontrado, intente nuevamente")
+                    statusText.AppendText(vbCrLf & "Error: Hub no encontrado, intente nuevamente")
                     labelStatus.Text = "Error: Hub no encontrado, intente nuevamente"
                     loading.Visible = False
                 End If
@@ -62,7 +62,7 @@ Public Class Form1
                 SerialPort1.Close()
                 conectar.Text = "Conectar"
                 grupo.Enabled = False
-                statusText.AppendText(Chr(13) & Chr(10) & "Puerto Cerrado")
+                statusText.AppendText(vbCrLf & "Puerto Cerrado")
                 serialPortStatus = False
                 labelStatus.Text = "Desconectado"
                 loading.Visible = False
@@ -102,7 +102,7 @@ Public Class Form1
             Dim d As New SetTextCallback(AddressOf logger)
             Me.Invoke(d, New Object() {text})
         Else
-            statusText.AppendText(text & Chr(13) & Chr(10))
+            statusText.AppendText(text & vbCrLf)
         End If
     End Sub
     Private Sub loggerText(ByVal text As String)
@@ -114,7 +114,7 @@ Public Class Form1
         End If
     End Sub
     Private Sub loggerSave(ByVal mensaje As String)
-        loggerText(mensaje & Chr(13) & Chr(10))
+        loggerText(mensaje & vbCrLf)
     End Sub
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -149,7 +149,7 @@ Public Class Form1
             readFile.Clear()
             ' Header row for the CSV. Chr(59) is the ";" column separator, and hub "data" lines
             ' are appended below it.
-            readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" & Chr(13) & Chr(10)
+            readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" & vbCrLf
             ' Disabled so DoEvents inside delay cannot start a second download or a disconnect.
             grupo.Enabled = False
             conectar.Enabled = False
@@ -209,7 +209,7 @@ Public Class Form1
             conectar.Enabled = True
             loading.Visible = False
             ' Still equal to the header means no "data" line arrived for any month.
-            If readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" & Chr(13) & Chr(10) Then
+            If readFile.Text = "Fecha" & Chr(59) & "Nivel Freatico" & Chr(59) & "Flujo Total" & Chr(59) & "Flujo Instantáneo" & Chr(59) & "Velocidad Instantánea" & vbCrLf Then
                 labelStatus.Text = "No existen datos para el año seleccionado"
             Else
                 SaveFileDialog1.Filter = "Archivos CSV (*.csv*)|*.csv"
