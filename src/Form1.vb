@@ -142,7 +142,7 @@ Public Class Form1
             System.Threading.Thread.Sleep(10)
         Loop
     End Sub
-    Private Sub descargar_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles descargar.Click
+    Private Sub descargar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles descargar.Click
         Try
             Dim year = yearDate.Text
 
