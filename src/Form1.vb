@@ -92,7 +92,7 @@ Public Class Form1
 
     End Sub
 
-    Delegate Sub SetTextCallback(ByVal x As String)
+    Delegate Sub SetTextCallback(ByVal text As String)
 
     ''' <summary>
     ''' Called from DataReceived, so it marshals onto the UI thread before touching the textbox.
@@ -258,8 +258,7 @@ Public Class Form1
     ''' </summary>
     Private Sub delay(ByVal segundos As Integer)
         If segundos < 1 Then Return
-        Dim inicio As DateTime = DateTime.Now
-        Dim fin As DateTime = inicio.AddSeconds(segundos)
+        Dim fin As DateTime = DateTime.Now.AddSeconds(segundos)
         While DateTime.Now < fin
             Application.DoEvents()
         End While
