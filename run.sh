@@ -22,5 +22,5 @@ if [ "$1" = test ]; then
 fi
 socat pty,raw,echo=0,link=/dev/ttyUSB0 EXEC:"mono stubs/bin/Debug/net48/Hub.exe stubs/card" &
 trap "kill $!" EXIT
-x=(xvfb-run -a); [ -z "$DISPLAY" ] || x=()
-"${x[@]}" mono src/bin/Debug/net48/QuariRa.exe
+xvfb=(xvfb-run -a); [ -z "$DISPLAY" ] || xvfb=()
+"${xvfb[@]}" mono src/bin/Debug/net48/QuariRa.exe

@@ -1,5 +1,5 @@
-' The jobs of ../shared/PROJECT.md, through Form1 as the program opens it and by its buttons,
-' against the hub stand-in of stubs/ on /dev/ttyUSB0 (run by ./run.sh test).
+' Start, connect, disconnect, hub status and download, through Form1 as the program opens it
+' and by its buttons, against the hub stand-in of stubs/ on /dev/ttyUSB0 (run by ./run.sh test).
 Public Class Form1Tests
     Implements IDisposable
 
